@@ -14,8 +14,7 @@ Friend Class Driver
     Private WithEvents Ticker As New Timer With {.Interval = 50}
     Private Busy As Boolean
 
-    Public Sub New(ParamArray answers() As Object)
-        Array.ForEach(answers, AddressOf Me.Answers.Enqueue)
+    Public Sub New()
         Ticker.Start()
         Form = New Main
         Form.Show()
