@@ -40,6 +40,8 @@ Module Base64Encoding
             Exit Function
         End If
 
+        ' Line breaks, tabs and spaces, as in wrapped exports, are not data: drop them before grouping.
+        str = Replace(Replace(Replace(Replace(str, vbCr, ""), vbLf, ""), vbTab, ""), " ", "")
         flen = Len(str)
         fpos = 1
         plen = 1
@@ -57,14 +59,14 @@ Module Base64Encoding
             p(1) = ((c(1) * 16) And 240) Or ((c(2) And 60) / 4)
             p(2) = ((c(2) * 64) And 192) Or (c(3) And 63)
             res &= Chr(p(0))
-            ' An "=" in the third position means the group holds one byte. An "=" in the
-            ' fourth position means it holds two.
-            If (Mid(str, i + 2, 1)) = "=" Then
+            ' An "=" or the end of the text in the third position means the group holds one byte;
+            ' in the fourth position, two.
+            If (Mid(str, i + 2, 1)) = "=" Or i + 2 > flen Then
                 Exit For
             End If
 
             res &= Chr(p(1))
-            If (Mid(str, i + 3, 1)) = "=" Then
+            If (Mid(str, i + 3, 1)) = "=" Or i + 3 > flen Then
                 Exit For
             End If
 

@@ -35,6 +35,7 @@ Public Class ProgramTests
         Assert.Equal("Man", Base64Encoding.base64_dec_buffer("TWFu"))
         Assert.Equal("Ma", Base64Encoding.base64_dec_buffer("TWE="))
         Assert.Equal("M", Base64Encoding.base64_dec_buffer("TQ=="))
+        Assert.Equal("ManMa", Base64Encoding.base64_dec_buffer("TWFu" & vbCrLf & "TWE="))
         Assert.Equal("TWFu", Base64Encoding.HexToBase64("4d616e"))
         Assert.Equal("TWE=", Base64Encoding.HexToBase64("4D61"))
         Assert.Equal("/w==", Base64Encoding.HexToBase64("FF"))
