@@ -406,7 +406,7 @@ Public Class Main
                 ' Windows Server 2008 (NT 6.0)
                 If Environment.OSVersion.VersionString.Contains("NT 6.0") Then
 
-                    ' Create a PKCS10 request v2.0 for this DC, with its DNS name as subject and the selected key length
+                    ' Create a PKCS10 request v2.0 for this DC, with the checked subject and the selected key length
 
                     Dim Win2kCSPAttribute As New CX509AttributeCspProvider
                     Dim DCCertEnrollmentPrivateKey As New CX509PrivateKey
@@ -435,7 +435,7 @@ Public Class Main
                     ' Initialize and encode PKCS10 request v2, binding the private key generated before
                     p10Request.InitializeFromPrivateKey(X509CertificateEnrollmentContext.ContextMachine, DCCertEnrollmentPrivateKey, "")
 
-                    subjectName = "CN=" & LocalDNSHostName
+                    subjectName = Me.subjectTextBox.Text
                     requestNames.Encode(subjectName, X500NameFlags.XCN_CERT_NAME_STR_SEMICOLON_FLAG)
                     p10Request.Subject = requestNames
 
@@ -446,7 +446,7 @@ Public Class Main
                     Dim saltNameExtension As New CX509ExtensionAlternativeNames
                     Dim objectIdentifier As New CObjectId
                     objectIdentifier.InitializeFromValue(otherNameOID)
-                    dcGuidAltName.InitializeFromOtherName(objectIdentifier, EncodingType.XCN_CRYPT_STRING_ANY, DomainControllerGUID, True)
+                    dcGuidAltName.InitializeFromOtherName(objectIdentifier, EncodingType.XCN_CRYPT_STRING_HEX, DomainControllerGUID, True)
                     altNames.Add(dcGuidAltName)
 
                     Dim oDNSAltName As New CAlternativeName

@@ -24,6 +24,7 @@ Namespace CERTENROLLLib
 
     Public Enum EncodingType
         XCN_CRYPT_STRING_BASE64 = 1
+        XCN_CRYPT_STRING_HEX = 4
         XCN_CRYPT_STRING_ANY = 7
     End Enum
 
@@ -46,11 +47,11 @@ Namespace CERTENROLLLib
     Friend Module Encoding
 
         ''' <summary>
-        ''' BASE64 is base64; ANY takes a PEM block, bare base64, or hex digits (as the DC GUID comes).
+        ''' BASE64 is base64, HEX hex digits; ANY takes a PEM block or bare base64.
         ''' </summary>
         Function Decode(ByVal data As String, ByVal encoding As EncodingType) As Byte()
             data = Regex.Replace(data, "-----[^-]+-----|\s", "")
-            If encoding = EncodingType.XCN_CRYPT_STRING_ANY AndAlso Regex.IsMatch(data, "^([0-9A-Fa-f]{2})+$") Then
+            If encoding = EncodingType.XCN_CRYPT_STRING_HEX Then
                 Return Org.BouncyCastle.Utilities.Encoders.Hex.Decode(data)
             End If
             Return Convert.FromBase64String(data)
