@@ -99,6 +99,7 @@ Public Class Main
             ' DomainController-template certificates are not counted, shown or offered for
             ' removal.
             Me.CurrentDCCertificates = DCCertCollection.Find(CAPICOM_CERTIFICATE_FIND_TYPE.CAPICOM_CERTIFICATE_FIND_TEMPLATE_NAME, "DomainController", True)
+            DCStore.Close()
         Catch ex As Exception
             ' On failure CurrentDCCertificates keeps its previous value, which may still be
             ' Nothing.
@@ -343,6 +344,7 @@ Public Class Main
                     ' read-only one.
                     aStore3.Open(CAPICOM_STORE_LOCATION.CAPICOM_LOCAL_MACHINE_STORE, "My", CAPICOM_STORE_OPEN_MODE.CAPICOM_STORE_OPEN_READ_WRITE)
                     aStore3.Remove(CertToRemove)
+                    aStore3.Close()
                     MsgBox("El certificado fue eliminado con éxito")
                 Catch ex As Exception
                     MsgBox("Se produjo el siguiente error intentando borrar el certificado: " & vbCr & ex.Message)

@@ -45,6 +45,10 @@ Namespace CAPICOM
             X509Store.Remove(certificate.X509)
         End Sub
 
+        Public Sub Close()
+            X509Store.Close()
+        End Sub
+
     End Class
 
     Public Class Certificate
