@@ -314,8 +314,7 @@ Public Class Main
 
         ' Show the current DC certificate(s) using the appropriate CryptoAPI function
         Try
-            Dim selectedcert As Certificates
-            selectedcert = CurrentDCCertificates.Select("Certificados de Controlador de Dominio", "La siguiente lista muestra los certificados de Controlador de Dominio instalados. Para ver los detalles de un certificado, selecciónelo y pulse Ver Certificado.", False)
+            CurrentDCCertificates.Select("Certificados de Controlador de Dominio", "La siguiente lista muestra los certificados de Controlador de Dominio instalados. Para ver los detalles de un certificado, selecciónelo y pulse Ver Certificado.", False)
         Catch
             ' silently return
         End Try
@@ -365,7 +364,6 @@ Public Class Main
     Private Sub RequestCertificateButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RequestCertificateButton.Click
 
         Dim SaveDialog As New SaveFileDialog
-        Dim Utils As New Utilities
 
         Dim p10Request As New CX509CertificateRequestPkcs10
         Dim dcGuidAltName As New CAlternativeName

@@ -18,9 +18,6 @@ Namespace CAPICOM
         CAPICOM_CERTIFICATE_FIND_TEMPLATE_NAME = 4
     End Enum
 
-    Public Class Utilities
-    End Class
-
     Public Class Store
 
         Private X509Store As X509Store
