@@ -11,7 +11,7 @@ Module Base64Encoding
     Const base64_alphabet As String = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz0123456789+/="
 
     Private Function unbase64(ByVal ch As String) As Byte
-        Dim out As Integer, lookup As Byte
+        Dim out As Integer
 
         ' Padding decodes as 0. Any character outside the alphabet also becomes 0.
         If Left(ch, 1) = "=" Then
@@ -19,8 +19,7 @@ Module Base64Encoding
         Else
             out = InStr(1, base64_alphabet, Left(ch, 1), CompareMethod.Binary) - 1
             If out = -1 Then out = 0
-            lookup = CByte(out)
-            unbase64 = lookup
+            unbase64 = CByte(out)
         End If
     End Function
 
@@ -32,7 +31,7 @@ Module Base64Encoding
         End If
     End Function
     Public Function base64_dec_buffer(ByVal str As String) As String
-        Dim fpos, flen, i, plen As Integer
+        Dim flen, i As Integer
         Dim c(3) As Byte, p(2) As Byte, res As String
 
         If Len(str) = 0 Then
@@ -43,8 +42,6 @@ Module Base64Encoding
         ' Line breaks, tabs and spaces, as in wrapped exports, are not data: drop them before grouping.
         str = Replace(Replace(Replace(Replace(str, vbCr, ""), vbLf, ""), vbTab, ""), " ", "")
         flen = Len(str)
-        fpos = 1
-        plen = 1
         ' Each four characters give up to three bytes. For example, "TQ==" gives T=19 and
         ' Q=16, so p(0) = 76 Or 1 = 77, which is "M".
         For i = 1 To flen Step 4
@@ -75,7 +72,7 @@ Module Base64Encoding
         base64_dec_buffer = res
     End Function
     Public Function base64_enc_buffer(ByVal str As String) As String
-        Dim fpos, flen, i, plen As Integer
+        Dim flen, i As Integer
         Dim p(2) As Byte, c(3) As Byte, res As String
 
         If Len(str) = 0 Then
@@ -84,8 +81,6 @@ Module Base64Encoding
         End If
 
         flen = Len(str)
-        fpos = 1
-        plen = 1
         ' Each three characters become four. For example, "Ma" (77, 97) gives 19, 22 and 4,
         ' which is "TWE=".
         For i = 1 To flen Step 3
@@ -129,7 +124,7 @@ Module Base64Encoding
     End Function
 
     Public Function HexToBase64(ByVal str As String) As String
-        Dim fpos, flen, i, plen As Integer
+        Dim flen, i As Integer
         Dim p(2) As Byte, c(3) As Byte, res As String
 
         If Len(str) = 0 Then
@@ -141,8 +136,6 @@ Module Base64Encoding
         str = str.ToUpper()
 
         flen = Len(str)
-        fpos = 1
-        plen = 1
         ' Six hex digits make three bytes. An odd length leaves a single digit, which
         ' HexByteToChar rejects by throwing.
         For i = 1 To flen Step 6
