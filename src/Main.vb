@@ -165,14 +165,12 @@ Public Class Main
     Private Function String2Hex(ByVal str As String) As String
 
         Dim resultado As String
-        Dim asciiInt As String
         resultado = ""
         For i As Integer = 1 To str.Length
             ' No zero padding here, unlike ByteArray2String. Characters below code 16 would give a
             ' single digit and break the lengths computed from this string. For example, "-" gives
             ' "2D".
-            asciiInt = Hex(Asc(Mid(str, i, 1)))
-            resultado &= asciiInt
+            resultado &= Hex(Asc(Mid(str, i, 1)))
         Next
 
         String2Hex = resultado
@@ -207,7 +205,7 @@ Public Class Main
     Private Function MakeUnellegantWorkaround(ByVal dnsName As String, ByVal dcGUID As String) As String
 
         Dim unellegantWorkAround As String, lengthString As String
-        Dim dnsNameHexString, actualName As String
+        Dim actualName As String
         Dim actualNameLength As Byte
 
         ' Workaround for the "otherName" attribute issue in Windows 2000 DC certificate requests.
@@ -220,10 +218,8 @@ Public Class Main
         '     [2] dNSName                                       82 LL <DNS name>
         '   }
 
-        dnsNameHexString = String2Hex(dnsName)
-
         ' Build the dnsName portion of the general string to add
-        actualName = dnsNameHexString
+        actualName = String2Hex(dnsName)
         ' Hex length is always even, so the division is exact. A Byte above 255 throws
         ' OverflowException. Only a single length byte is written, which is the DER short form for
         ' lengths up to 127. That limits dnsName here to 92 characters, because the outer content
