@@ -333,13 +333,13 @@ Public Class Main
 
             If Response = MsgBoxResult.Yes Then
                 Try
-                    Dim aStore3 As Store
-                    aStore3 = New Store
+                    Dim readWriteStore As Store
+                    readWriteStore = New Store
                     ' A separate read-write store is opened here; the count is read through a
                     ' read-only one.
-                    aStore3.Open(CAPICOM_STORE_LOCATION.CAPICOM_LOCAL_MACHINE_STORE, "My", CAPICOM_STORE_OPEN_MODE.CAPICOM_STORE_OPEN_READ_WRITE)
-                    aStore3.Remove(CertToRemove)
-                    aStore3.Close()
+                    readWriteStore.Open(CAPICOM_STORE_LOCATION.CAPICOM_LOCAL_MACHINE_STORE, "My", CAPICOM_STORE_OPEN_MODE.CAPICOM_STORE_OPEN_READ_WRITE)
+                    readWriteStore.Remove(CertToRemove)
+                    readWriteStore.Close()
                     MsgBox("El certificado fue eliminado con éxito")
                 Catch ex As Exception
                     MsgBox("Se produjo el siguiente error intentando borrar el certificado: " & vbCr & ex.Message)
